@@ -6,6 +6,13 @@ Imports TALMEBEX.Services.Base.BusinessObjects
 Public Class ContainerPeerGroup
     Inherits WICBusinessObject
 
+    Private _ProdCon_ID As Guid
+    ''' <summary>
+    ''' Byte limits the number to 0 through 255. Out-of-range incoming data fails
+    ''' deserialization.
+    ''' </summary>
+    Private _PeerGroupNumber As Byte
+
     <DataMember()> _
     Public Overridable Property ID As Guid
 
@@ -46,5 +53,29 @@ Public Class ContainerPeerGroup
     ''' </summary>
     <DataMember()> _
     Public Overridable Property EffectiveDt As DateTimeOffset
+
+    <DataMember()> _
+    Public Overridable Property ProdCon_ID() As Guid
+        Get
+            Return _ProdCon_ID
+        End Get
+        Set(ByVal value As Guid)
+            _ProdCon_ID = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' PG_ID and PeerGroupNumber are both carried. Nothing keeps them in step, so a caller
+    ''' changing one must update the other.
+    ''' </summary>
+    <DataMember()> _
+    Public Overridable Property PeerGroupNumber() As Byte
+        Get
+            Return _PeerGroupNumber
+        End Get
+        Set(ByVal value As Byte)
+            _PeerGroupNumber = value
+        End Set
+    End Property
 
 End Class
