@@ -1,5 +1,3 @@
-Imports System.Data
-
 Public Class ModelRxConvertorTests
 
     Private Shared ReadOnly T0 As New DateTime(2020, 1, 1)
