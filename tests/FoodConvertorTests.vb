@@ -1,5 +1,3 @@
-Imports System.Data
-
 ' Runs apart from other test classes: the save test moves the local time zone off UTC for a moment.
 <CollectionDefinition("LocalClock", DisableParallelization:=True)>
 <Collection("LocalClock")>
