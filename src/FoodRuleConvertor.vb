@@ -1,5 +1,6 @@
 Imports TALMEBEX.Services.FoodManagement.Datasets
 Imports TALMEBEX.Services.Base.BusinessObjects
+Imports System.Data
 
 '****************************************************
 ' Class FoodRuleConvertor
