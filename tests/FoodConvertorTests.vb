@@ -3,31 +3,8 @@
 <Collection("LocalClock")>
 Public Class FoodConvertorTests
 
-    Private Shared ReadOnly Eff As New DateTimeOffset(2024, 3, 1, 8, 0, 0, TimeSpan.FromHours(-5))
-    Private Shared ReadOnly Old As New DateTime(2020, 1, 1)
-
-    ' Adds a row with a new ID and every required column filled, then sets the given name/value pairs.
-    Private Shared Function Add(table As DataTable, ParamArray pairs() As Object) As DataRow
-        Dim row = table.NewRow()
-        For Each col As DataColumn In table.Columns
-            If col.AllowDBNull Then Continue For
-            If col.DataType Is GetType(String) Then
-                row(col) = col.ColumnName
-            ElseIf col.DataType Is GetType(DateTimeOffset) Then
-                row(col) = Eff
-            ElseIf col.DataType Is GetType(DateTime) Then
-                row(col) = Old
-            Else
-                row(col) = Activator.CreateInstance(col.DataType)
-            End If
-        Next
-        row("ID") = Guid.NewGuid()
-        For i = 0 To pairs.Length - 1 Step 2
-            row(CStr(pairs(i))) = pairs(i + 1)
-        Next
-        table.Rows.Add(row)
-        Return row
-    End Function
+    Private Shared ReadOnly Eff As DateTimeOffset = TestRows.Effective
+    Private Shared ReadOnly Old As DateTime = TestRows.Old
 
     Private Shared Function Id(row As DataRow) As Guid
         Return CType(row("ID"), Guid)

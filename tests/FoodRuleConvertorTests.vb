@@ -40,11 +40,6 @@ Public Class FoodRuleConvertorTests
             .MaxAgeMoNr = 4, .BFLevelCd = "F", .isNew = isNew, .isChanged = isChanged, .InsertDt = Old, .ModifyDt = Old}
     End Function
 
-    ' A stamp set by the convertor, in UTC, during the save (the column keeps no Kind).
-    Private Shared Sub Stamped(value As DateTime, before As DateTime)
-        Assert.InRange(value, before, DateTime.UtcNow)
-    End Sub
-
     <Fact>
     Public Sub ReadBuildsRulesWithTheirLinksProfilesAndCategories()
         Dim ds As New FoodRulesDataset
@@ -126,11 +121,11 @@ Public Class FoodRuleConvertorTests
         Assert.Equal(DataRowState.Modified, ruleA.RowState)
         Assert.Equal("Milk 2", ruleA.Name)
         Assert.Equal(Old, ruleA.InsertDt)
-        Stamped(ruleA.ModifyDt, before)
+        AssertStamped(ruleA.ModifyDt, before)
         Dim rowN = ds.FoodRule.FindByID(n)
         Assert.Equal(DataRowState.Added, rowN.RowState)
-        Stamped(rowN.InsertDt, before)
-        Stamped(rowN.ModifyDt, before)
+        AssertStamped(rowN.InsertDt, before)
+        AssertStamped(rowN.ModifyDt, before)
         Assert.Equal(Eff, rowN.EffectiveDt)
         Assert.Equal(DataRowState.Added, rowN.GetFoodRuleProdRows.Single().RowState)
         Assert.Equal(DataRowState.Added, rowN.GetFoodRulePartProfileRows.Single().RowState)
@@ -138,25 +133,25 @@ Public Class FoodRuleConvertorTests
         Assert.Equal(DataRowState.Modified, prodA.RowState)
         Assert.Equal(5D, ds.FoodRuleProd.FindByID(pa).NutritionalEqNr)
         Assert.Equal(Old, ds.FoodRuleProd.FindByID(pa).InsertDt)
-        Stamped(ds.FoodRuleProd.FindByID(pa).ModifyDt, before)
+        AssertStamped(ds.FoodRuleProd.FindByID(pa).ModifyDt, before)
         Dim newProdA = ruleA.GetFoodRuleProdRows.Single(Function(r) r.ID <> pa)
         Assert.Equal(DataRowState.Added, newProdA.RowState)
-        Stamped(newProdA.InsertDt, before)
+        AssertStamped(newProdA.InsertDt, before)
         Assert.Equal(DataRowState.Deleted, linkA.RowState)
         Dim newLinkA = ruleA.GetFoodRulePartProfileRows.Single()
         Assert.Equal(DataRowState.Added, newLinkA.RowState)
         Assert.Equal("I", newLinkA.Status)
-        Stamped(newLinkA.InsertDt, before)
+        AssertStamped(newLinkA.InsertDt, before)
 
         Assert.Equal({DataRowState.Deleted, DataRowState.Deleted, DataRowState.Deleted},
                      {ruleD.RowState, prodD.RowState, linkD.RowState})
 
         Assert.Equal(DataRowState.Modified, prof1.RowState)
         Assert.Equal(Old, prof1.InsertDt)
-        Stamped(prof1.ModifyDt, before)
+        AssertStamped(prof1.ModifyDt, before)
         Dim prof2 = ds.ParticipantProfile.FindByID(p2.ID)
         Assert.Equal(DataRowState.Added, prof2.RowState)
-        Stamped(prof2.InsertDt, before)
+        AssertStamped(prof2.InsertDt, before)
         Assert.Equal(CByte(4), prof2.MaxAgeMoNr)
     End Sub
 
@@ -210,19 +205,19 @@ Public Class FoodRuleConvertorTests
 
         Assert.Equal(1, ds.FoodRule.Rows.Count)
         Assert.Equal(DataRowState.Modified, ruleA.RowState)
-        Stamped(ruleA.InsertDt, before)
+        AssertStamped(ruleA.InsertDt, before)
         Assert.Equal(1, ds.FoodRuleProd.Rows.Count)
         Dim prodRow = ds.FoodRuleProd(0)
         Assert.Equal(DataRowState.Modified, prodRow.RowState)
-        Stamped(prodRow.InsertDt, before)
+        AssertStamped(prodRow.InsertDt, before)
         Assert.Equal(1, ds.FoodRulePartProfile.Rows.Count)
         Dim linkRow = ds.FoodRulePartProfile(0)
         Assert.Equal("I", linkRow.Status)
-        Stamped(linkRow.InsertDt, before)
+        AssertStamped(linkRow.InsertDt, before)
         Assert.Equal(1, ds.ParticipantProfile.Rows.Count)
         Dim prof = ds.ParticipantProfile(0)
         Assert.Equal("IN", prof.ParticipantTypeCd)
-        Stamped(prof.InsertDt, before)
+        AssertStamped(prof.InsertDt, before)
     End Sub
 
     <Fact>

@@ -1,63 +1,43 @@
 Public Class FoodRulesReadOnlyConvertorTests
 
-    ' Adds a row: required columns get a default (a new Guid for ID), then the given name/value pairs.
-    Private Shared Function AddRow(ByVal table As Data.DataTable, ByVal ParamArray pairs() As Object) As Data.DataRow
-        Dim row As Data.DataRow = table.NewRow()
-        For Each col As Data.DataColumn In table.Columns
-            If col.AllowDBNull Then Continue For
-            If col.ColumnName = "ID" Then
-                row(col) = Guid.NewGuid()
-            ElseIf col.DataType Is GetType(String) Then
-                row(col) = "x"
-            Else
-                row(col) = Activator.CreateInstance(col.DataType)
-            End If
-        Next
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            row(CStr(pairs(i))) = pairs(i + 1)
-        Next
-        table.Rows.Add(row)
-        Return row
-    End Function
-
     ' Two rows in each root table with children (the first with children, the second with none),
     ' one row in each other root table, and one orphan child; every nullable column left null.
     Private Shared Function BuildDataset() As FoodRulesReadOnlyDataset
         Dim ds As New FoodRulesReadOnlyDataset()
-        Dim m1 = AddRow(ds.MRxReadOnly)
-        AddRow(ds.MRxReadOnly)
-        AddRow(ds.MRxPPReadOnly, "MRx_ID", m1("ID"))
-        AddRow(ds.MRxPPReadOnly, "MRx_ID", Guid.NewGuid())
+        Dim m1 = Add(ds.MRxReadOnly)
+        Add(ds.MRxReadOnly)
+        Add(ds.MRxPPReadOnly, "MRx_ID", m1("ID"))
+        Add(ds.MRxPPReadOnly, "MRx_ID", Guid.NewGuid())
 
-        Dim p1 = AddRow(ds.PProfileReadOnly)
-        Dim p2 = AddRow(ds.PProfileReadOnly)
+        Dim p1 = Add(ds.PProfileReadOnly)
+        Dim p2 = Add(ds.PProfileReadOnly)
         Dim rule1 As Guid = Guid.NewGuid(), model1 As Guid = Guid.NewGuid()
-        AddRow(ds.FoodRuleForProfile, "ProfileID", p1("ID"), "FoodRuleID", rule1)
-        AddRow(ds.FoodRuleForProfile, "ProfileID", p2("ID"), "FoodRuleID", Guid.NewGuid())
-        AddRow(ds.FoodInFoodRule, "FoodRuleID", rule1)
-        AddRow(ds.ModelForProfile, "ProfileID", p1("ID"), "ModelRxID", model1)
-        AddRow(ds.ModelForProfile, "ProfileID", p2("ID"), "ModelRxID", Guid.NewGuid())
-        AddRow(ds.FoodInModel, "ModelRxID", model1)
-        AddRow(ds.FoodChange, "PPro_ID", p1("ID"))
+        Add(ds.FoodRuleForProfile, "ProfileID", p1("ID"), "FoodRuleID", rule1)
+        Add(ds.FoodRuleForProfile, "ProfileID", p2("ID"), "FoodRuleID", Guid.NewGuid())
+        Add(ds.FoodInFoodRule, "FoodRuleID", rule1)
+        Add(ds.ModelForProfile, "ProfileID", p1("ID"), "ModelRxID", model1)
+        Add(ds.ModelForProfile, "ProfileID", p2("ID"), "ModelRxID", Guid.NewGuid())
+        Add(ds.FoodInModel, "ModelRxID", model1)
+        Add(ds.FoodChange, "PPro_ID", p1("ID"))
 
-        Dim prod1 = AddRow(ds.ProductReadOnly)
-        AddRow(ds.ProductReadOnly)
-        AddRow(ds.FRProdReadOnly, "Prod_ID", prod1("ID"))
-        Dim pc1 = AddRow(ds.ProdContainerReadOnly, "Prod_ID", prod1("ID"))
-        AddRow(ds.MPContainerReadOnly, "PCon_ID", pc1("ID"))
-        AddRow(ds.FIRebateRateRO, "PCon_ID", pc1("ID"))
-        Dim dp1 = AddRow(ds.DetailProductReadOnly, "PCon_ID", pc1("ID"))
-        AddRow(ds.DetailProductReadOnly, "PCon_ID", pc1("ID"))
-        AddRow(ds.UPCRebateRateRO, "DP_ID", dp1("ID"))
-        AddRow(ds.DetailProductPeerGroupReadOnly, "DP_ID", dp1("ID"))
+        Dim prod1 = Add(ds.ProductReadOnly)
+        Add(ds.ProductReadOnly)
+        Add(ds.FRProdReadOnly, "Prod_ID", prod1("ID"))
+        Dim pc1 = Add(ds.ProdContainerReadOnly, "Prod_ID", prod1("ID"))
+        Add(ds.MPContainerReadOnly, "PCon_ID", pc1("ID"))
+        Add(ds.FIRebateRateRO, "PCon_ID", pc1("ID"))
+        Dim dp1 = Add(ds.DetailProductReadOnly, "PCon_ID", pc1("ID"))
+        Add(ds.DetailProductReadOnly, "PCon_ID", pc1("ID"))
+        Add(ds.UPCRebateRateRO, "DP_ID", dp1("ID"))
+        Add(ds.DetailProductPeerGroupReadOnly, "DP_ID", dp1("ID"))
 
-        Dim fr1 = AddRow(ds.FoodRuleReadOnly)
-        AddRow(ds.FoodRuleReadOnly)
-        AddRow(ds.FRPPReadOnly, "FDR_ID", fr1("ID"))
+        Dim fr1 = Add(ds.FoodRuleReadOnly)
+        Add(ds.FoodRuleReadOnly)
+        Add(ds.FRPPReadOnly, "FDR_ID", fr1("ID"))
 
-        AddRow(ds.FoodCategoryReadOnly)
-        AddRow(ds.WICFormulaLevelReadOnly)
-        AddRow(ds.InvalidDetailProductReadOnly, "UPCPLUNumber", "012345")
+        Add(ds.FoodCategoryReadOnly)
+        Add(ds.WICFormulaLevelReadOnly)
+        Add(ds.InvalidDetailProductReadOnly, "UPCPLUNumber", "012345")
         ds.AcceptChanges()
         Return ds
     End Function

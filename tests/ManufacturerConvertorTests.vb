@@ -41,10 +41,6 @@ Public Class ManufacturerConvertorTests
                                       .InsertDt = T0, .ModifyStfpID = Stf, .ModifyDt = T0, .EffectiveDt = D0, .EndDt = D1, .isNew = isNew, .isChanged = isChanged}
     End Function
 
-    Private Shared Sub AssertStamped(value As DateTime, before As DateTime)
-        Assert.InRange(value, before, DateTime.UtcNow)
-    End Sub
-
     <Fact>
     Public Sub ReadFillsEachListAsTheDatasetHoldsIt()
         Dim ds As New ManufacturerDataset()
