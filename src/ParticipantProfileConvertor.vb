@@ -131,6 +131,11 @@ Public Class ParticipantProfileConvertor
             row.SetBFLevelCdNull()
         End If
         row.CombineAverageIn = obj.CombineAverageIn
+        If obj.HasChangeFoodRule.HasValue Then
+            row.HasChangeFoodRule = obj.HasChangeFoodRule.Value
+        Else
+            row.SetHasChangeFoodRuleNull()
+        End If
 
     End Sub
 
@@ -228,7 +233,7 @@ Public Class ParticipantProfileConvertor
 
     Private Sub DeletetableModRXPartProfileRow(ByVal ModRXPartProfileList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ModRXPartProfile), ByVal tableModRXPartProfile As ParticipantProfilesDataset.ModRXPartProfileDataTable)
         Dim ModRXPartProfile As ModRXPartProfile
-        For Each ModRXPartProfile In ModRXPartProfileList
+        For Each ModRXPartProfile In If(ModRXPartProfileList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ModRXPartProfile))
             Dim tableModRXPartProfileRow As ParticipantProfilesDataset.ModRXPartProfileRow = _
                       tableModRXPartProfile.FindByID(ModRXPartProfile.ID)
             If tableModRXPartProfileRow IsNot Nothing Then
@@ -247,11 +252,12 @@ Public Class ParticipantProfileConvertor
 
     ''' <summary>
     ''' Applies the same new, changed and deleted rules as for profiles, limited to one profile's
-    ''' links. Deleted links with no matching row are skipped.
+    ''' links. Deleted links with no matching row are skipped, and so is a link or deleted list
+    ''' left unset, as deserialization leaves it when the sender omits it.
     ''' </summary>
     Private Sub LoadModRXPartProfileList(ByVal ModRXPartProfileList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ModRXPartProfile), ByVal ModRXPartProfileDeletedList As TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ModRXPartProfile), ByVal tableModRXPartProfile As ParticipantProfilesDataset.ModRXPartProfileDataTable)
         Dim ModRXPartProfile As ModRXPartProfile
-        For Each ModRXPartProfile In ModRXPartProfileList
+        For Each ModRXPartProfile In If(ModRXPartProfileList, New TALMEBEX.Services.Base.BusinessObjects.ServiceList(Of ModRXPartProfile))
             If ModRXPartProfile.isNew = True Then
                 Dim tableModRXPartProfileRow As ParticipantProfilesDataset.ModRXPartProfileRow = tableModRXPartProfile.FindByID(ModRXPartProfile.ID)
                 If tableModRXPartProfileRow Is Nothing Then

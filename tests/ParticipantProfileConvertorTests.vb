@@ -67,6 +67,7 @@ Public Class ParticipantProfileConvertorTests
         Dim ds As New ParticipantProfilesDataset()
         Dim changedRow = AddProfile(ds, Guid.NewGuid(), "EX")
         changedRow.MinAgeMoNr = 3
+        changedRow.HasChangeFoodRule = False
         Dim deletedRow = AddProfile(ds, Guid.NewGuid(), Nothing)
         Dim deletedLink = AddLink(ds, Guid.NewGuid(), deletedRow.ID)
         ds.AcceptChanges()
@@ -77,10 +78,11 @@ Public Class ParticipantProfileConvertorTests
         changed.Status = "I"
         changed.BFLevelCd = String.Empty
         changed.MinAgeMoNr = Nothing
+        changed.HasChangeFoodRule = Nothing
         Dim deleted = entity.ParticipantProfileList(1)
         entity.ParticipantProfileList.Remove(deleted)
         entity.ParticipantProfileDeletedList.Add(deleted)
-        Dim added As New ParticipantProfile With {.ID = Guid.NewGuid(), .ParticipantTypeCd = "C", .Status = "A", .MinAgeMoNr = 12, .BFLevelCd = "PB", .isNew = True}
+        Dim added As New ParticipantProfile With {.ID = Guid.NewGuid(), .ParticipantTypeCd = "C", .Status = "A", .MinAgeMoNr = 12, .BFLevelCd = "PB", .HasChangeFoodRule = True, .isNew = True}
         Dim newLink = Link(Guid.NewGuid(), added.ID)
         newLink.isNew = True
         added.ModRXPartProfileList.Add(newLink)
@@ -94,12 +96,14 @@ Public Class ParticipantProfileConvertorTests
         Assert.Equal("I", changedRow.Status)
         Assert.True(changedRow.IsBFLevelCdNull())
         Assert.True(changedRow.IsMinAgeMoNrNull())
+        Assert.True(changedRow.IsHasChangeFoodRuleNull())
         Assert.InRange(changedRow.ModifyDt, before, DateTime.UtcNow)
         Assert.Equal(Stamp, changedRow.InsertDt)
         Dim addedRow = ds.ParticipantProfile.FindByID(added.ID)
         Assert.Equal(DataRowState.Added, addedRow.RowState)
         Assert.Equal(CByte(12), addedRow.MinAgeMoNr)
         Assert.Equal("PB", addedRow.BFLevelCd)
+        Assert.True(addedRow.HasChangeFoodRule)
         Assert.InRange(addedRow.InsertDt, before, DateTime.UtcNow)
         Assert.InRange(addedRow.ModifyDt, before, DateTime.UtcNow)
         Dim addedLink = Assert.Single(addedRow.GetModRXPartProfileRows())
@@ -118,7 +122,8 @@ Public Class ParticipantProfileConvertorTests
         Dim missing As New ParticipantProfile With {.ID = Guid.NewGuid(), .Status = "A", .isChanged = True}
         missing.ModRXPartProfileList.Add(New ModRXPartProfile With {.ID = Guid.NewGuid(), .isNew = True})
         entity.ParticipantProfileList.Add(missing)
-        entity.ParticipantProfileList.Add(New ParticipantProfile With {.ID = existing.ID, .ParticipantTypeCd = "W", .Status = "A", .isNew = True})
+        entity.ParticipantProfileList.Add(New ParticipantProfile With {.ID = existing.ID, .ParticipantTypeCd = "W", .Status = "A", .isNew = True,
+            .ModRXPartProfileList = Nothing, .ModRXPartProfileDeletedList = Nothing})
 
         Call New ParticipantProfileConvertor().LoadCollectionIntoDataset(ds, entity)
 
