@@ -78,17 +78,13 @@ Public Class FoodDatasetEntity
         End Set
     End Property
 
-    ''' <summary>
-    ''' _serviceMessages and _ServiceMessages are the same field, because Visual Basic
-    ''' identifiers ignore case.
-    ''' </summary>
     <DataMember()> _
     Public Overridable Property ServiceMessages() As ServiceList(Of String)
         Get
-            Return _serviceMessages
+            Return _ServiceMessages
         End Get
         Set(ByVal value As ServiceList(Of String))
-            _serviceMessages = value
+            _ServiceMessages = value
         End Set
     End Property
 

@@ -1,6 +1,6 @@
 Imports System.Runtime.Serialization
 Imports TALMEBEX.Services.Base.BusinessObjects
-Imports System.text
+Imports System.Text
 Imports Microsoft.VisualBasic
 
 Partial Public Class UPCDetailHostFileRecord
@@ -40,7 +40,7 @@ Partial Public Class UPCDetailHostFileRecord
     ''' Fixed message type with no setter and no DataMember, so every record reports "1344" and the
     ''' value is never serialized.
     ''' </summary>
-    Private _messageTYpe As String = "1344"
+    Private _MessageType As String = "1344"
 
     <DataMember()> _
     Public Property RecordSeqID As Nullable(Of Int32)
@@ -48,12 +48,10 @@ Partial Public Class UPCDetailHostFileRecord
     Public ReadOnly Property RecordSeqIDString As String
         Get
             Dim str As String = String.Empty
-            ' VB names are case-insensitive, so _recordsEqID is the backing field of the
-            ' RecordSeqID auto-property.
-            If _recordsEqID.HasValue Then
+            If _RecordSeqID.HasValue Then
                 ' Pads to at least six digits, e.g. 42 gives "000042"; values above 999999 come
                 ' out longer, not truncated.
-                str = _recordsEqID.Value.ToString("000000")
+                str = _RecordSeqID.Value.ToString("000000")
             End If
             Return str
         End Get
@@ -64,7 +62,7 @@ Partial Public Class UPCDetailHostFileRecord
 
     Public ReadOnly Property MessageType As String
         Get
-            Return _messageTYpe
+            Return _MessageType
         End Get
 
     End Property
