@@ -286,7 +286,6 @@ Public Class DetailProductReadOnlyConvertor
                     End If
 
             End Select
-            tableUPCRebateRateRO.FindByID(obj.ID)
         Next
 
         ' Deletes run after inserts and updates, so an object present in both the list and the

@@ -761,13 +761,6 @@ Public Class FoodConvertor
           End If
 
       End Select
-
-
-      Dim rowContainerPeerGroupFinal As FoodDataset.ContainerPeerGroupRow = tableContainerPeerGroup.FindByID(ContainerPeerGroupItem.ID)
-      If Not rowContainerPeerGroupFinal Is Nothing Then
-        ' no child rows
-
-      End If
     Next
 
     '; For all the rows that were deleted, we will physically delete the
@@ -1176,13 +1169,6 @@ Public Class FoodConvertor
           End If
 
       End Select
-
-
-      Dim rowDetailProductPeerGroupFinal As FoodDataset.DetailProductPeerGroupRow = tableDetailProductPeerGroup.FindByID(DetailProductPeerGroupItem.ID)
-      If Not rowDetailProductPeerGroupFinal Is Nothing Then
-        ' no child rows
-
-      End If
     Next
 
     '; For all the rows that were deleted, we will physically delete the
@@ -1284,13 +1270,6 @@ Public Class FoodConvertor
           End If
 
       End Select
-
-
-      Dim rowDetailProductAPLTypeFinal As FoodDataset.DetailProductAPLTypeRow = tableDetailProductAPLType.FindByID(DetailProductAPLTypeItem.ID)
-      If Not rowDetailProductAPLTypeFinal Is Nothing Then
-        ' no child rows
-
-      End If
     Next
 
     '; For all the rows that were deleted, we will physically delete the
@@ -1594,13 +1573,6 @@ Public Class FoodConvertor
           End If
 
       End Select
-
-
-      Dim rowManufacturerFinal As FoodDataset.ManufacturerRow = tableManufacturer.FindByID(ManufacturerItem.ID)
-      If Not rowManufacturerFinal Is Nothing Then
-        ' no child rows
-
-      End If
     Next
 
     '; For all the rows that were deleted, we will physically delete the

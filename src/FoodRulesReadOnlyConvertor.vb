@@ -188,8 +188,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableMRxPPReadOnlyRow(aRow, aMRxPPReadOnly)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.MRxPPReadOnlyRow
-            aRow2 = tableMRxPPReadOnly.FindByID(aMRxPPReadOnly.ID)
         Next
 
         '--Remove objects
@@ -849,8 +847,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableUPCRebateRateRORow(aRow, aUPCRebateRateRO)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.UPCRebateRateRORow
-            aRow2 = tableUPCRebateRateRO.FindByID(aUPCRebateRateRO.ID)
         Next
 
         '--Remove objects
@@ -979,8 +975,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableDetailProductPeerGroupReadOnlyRow(aRow, aDetailProductPeerGroupReadOnly)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.DetailProductPeerGroupReadOnlyRow
-            aRow2 = tableDetailProductPeerGroupReadOnly.FindByID(aDetailProductPeerGroupReadOnly.ID)
         Next
 
         '--Remove objects
@@ -1089,8 +1083,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableFIRebateRateRORow(aRow, aFIRebateRateRO)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.FIRebateRateRORow
-            aRow2 = tableFIRebateRateRO.FindByID(aFIRebateRateRO.ID)
         Next
 
         '--Remove objects
@@ -1154,8 +1146,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableFRProdReadOnlyRow(aRow, aFRProdReadOnly)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.FRProdReadOnlyRow
-            aRow2 = tableFRProdReadOnly.FindByID(aFRProdReadOnly.ID)
         Next
 
         '--Remove objects
@@ -1236,8 +1226,6 @@ Public Class FoodRulesReadOnlyConvertor
                         UpdatetableFRPPReadOnlyRow(aRow, aFRPPReadOnly)
                     End If
             End Select
-            Dim aRow2 As FoodRulesReadOnlyDataset.FRPPReadOnlyRow
-            aRow2 = tableFRPPReadOnly.FindByID(aFRPPReadOnly.ID)
         Next
 
         '--Remove objects

@@ -363,8 +363,6 @@ Public Class ManufacturerConvertor
                         UpdatetableManufacturerRow(rowManufacturer, objManufacturer)
                     End If
             End Select
-            Dim rowManufacturerToKeep As Datasets.ManufacturerDataset.ManufacturerRow = _
-                tableManufacturer.FindByID(objManufacturer.ID)
         Next objManufacturer
         ' Deletes run after the insert and update loop, so an object that is also in the
         ' deleted list ends up deleted. Deleting a row added in this same pass removes it
@@ -544,8 +542,6 @@ Public Class ManufacturerConvertor
                         UpdatetableUPCRebateRateRow(rowUPCRebateRate, objUPCRebateRate)
                     End If
             End Select
-            Dim rowUPCRebateRateToKeep As Datasets.ManufacturerDataset.UPCRebateRateRow = _
-                tableUPCRebateRate.FindByID(objUPCRebateRate.ID)
         Next objUPCRebateRate
         DeletetableUPCRebateRateRow(_entity.UPCRebateRateDeletedList, tableUPCRebateRate)
 
@@ -675,8 +671,6 @@ Public Class ManufacturerConvertor
                         UpdatetableFIRebateRateRow(rowFIRebateRate, objFIRebateRate)
                     End If
             End Select
-            Dim rowFIRebateRateToKeep As Datasets.ManufacturerDataset.FIRebateRateRow = _
-                tableFIRebateRate.FindByID(objFIRebateRate.ID)
         Next objFIRebateRate
         DeletetableFIRebateRateRow(_entity.FIRebateRateDeletedList, tableFIRebateRate)
 

@@ -375,9 +375,6 @@ Public Class ModelRxConvertor
                         UpdatetableModRXPartProfileRow(row, obj)
                     End If
             End Select
-            Dim temp As ModelDatset.ModRXPartProfileRow = tableModRXPartProfile.FindByID(obj.ID)
-
-
         Next
 
         '-- Delete Rows
@@ -517,9 +514,6 @@ Public Class ModelRxConvertor
                         UpdatetableModProdContainerRow(row, obj)
                     End If
             End Select
-            Dim temp As ModelDatset.ModProdContainerRow = tableModProdContainer.FindByID(obj.ID)
-
-
         Next
 
         '-- Delete Rows
@@ -740,9 +734,6 @@ Public Class ModelRxConvertor
                         UpdatetableFIRebateRateModelRow(row, obj)
                     End If
             End Select
-            Dim temp As ModelDatset.FIRebateRateModelRow = tableFIRebateRateModel.FindByID(obj.ID)
-
-
         Next
 
         '-- Delete Rows
@@ -1029,9 +1020,6 @@ Public Class ModelRxConvertor
                         UpdatetableUPCRebateRateModelRow(row, obj)
                     End If
             End Select
-            Dim temp As ModelDatset.UPCRebateRateModelRow = tableUPCRebateRateModel.FindByID(obj.ID)
-
-
         Next
 
         '-- Delete Rows
@@ -1172,8 +1160,6 @@ Public Class ModelRxConvertor
                         UpdatetableParticipantProfileRow(row, obj)
                     End If
             End Select
-            Dim temp As ModelDatset.ParticipantProfileRow = tableParticipantProfile.FindByID(obj.ID)
-
         Next
 
         '-- Delete Rows

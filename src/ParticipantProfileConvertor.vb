@@ -275,7 +275,6 @@ Public Class ParticipantProfileConvertor
                 End If
 
             End If
-            Dim rowModRXPartProfile As ParticipantProfilesDataset.ModRXPartProfileRow = tableModRXPartProfile.FindByID(ModRXPartProfile.ID)
         Next
         DeletetableModRXPartProfileRow(ModRXPartProfileDeletedList, tableModRXPartProfile)
 
