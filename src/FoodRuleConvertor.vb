@@ -209,13 +209,11 @@ Public Class FoodRuleConvertor
                 ' gets no link changes. The sibling tables are reached through the DataSet
                 ' that owns tableFoodRule, so that table must belong to a FoodRulesDataset.
                 Dim tableFoodRuleProd As FoodRulesDataset.FoodRuleProdDataTable = _
-                                        CType(CType(tableFoodRule.DataSet,  _
-                                        FoodRulesDataset).FoodRuleProd, FoodRulesDataset.FoodRuleProdDataTable)
+                                        CType(tableFoodRule.DataSet, FoodRulesDataset).FoodRuleProd
                 LoadFoodRuleProdList(obj.FoodRuleProdList, obj.FoodRuleProdDeletedList, tableFoodRuleProd)
 
                 Dim tableFoodRulePartProfile As FoodRulesDataset.FoodRulePartProfileDataTable = _
-                                        CType(CType(tableFoodRule.DataSet,  _
-                                        FoodRulesDataset).FoodRulePartProfile, FoodRulesDataset.FoodRulePartProfileDataTable)
+                                        CType(tableFoodRule.DataSet, FoodRulesDataset).FoodRulePartProfile
                 LoadFoodRulePartProfileList(obj.FoodRulePartProfileList, obj.FoodRulePartProfileDeletedList, tableFoodRulePartProfile)
             End If
 

@@ -72,33 +72,33 @@ Public Class FoodRulesReadOnlyConvertor
                 ' Null stays distinct from zero. A null column gives Nothing, while a stored 0
                 ' gives a Nullable holding 0. Values range from 0 to 255 because the column is
                 ' Byte.
-                aMRxReadOnly.FullChecksNr = New Nullable(Of Byte)(aRow.FullChecksNr)
+                aMRxReadOnly.FullChecksNr = aRow.FullChecksNr
             End If
             If aRow.IsPartial2ChecksNrNull Then
                 aMRxReadOnly.Partial2ChecksNr = Nothing
             Else
-                aMRxReadOnly.Partial2ChecksNr = New Nullable(Of Byte)(aRow.Partial2ChecksNr)
+                aMRxReadOnly.Partial2ChecksNr = aRow.Partial2ChecksNr
             End If
             If aRow.IsPartial1ChecksNrNull Then
                 aMRxReadOnly.Partial1ChecksNr = Nothing
             Else
-                aMRxReadOnly.Partial1ChecksNr = New Nullable(Of Byte)(aRow.Partial1ChecksNr)
+                aMRxReadOnly.Partial1ChecksNr = aRow.Partial1ChecksNr
             End If
             aMRxReadOnly.DisplaySeqNr = aRow.DisplaySeqNr
             If aRow.IsFullFormulaChecksNrNull Then
                 aMRxReadOnly.FullFormulaChecksNr = Nothing
             Else
-                aMRxReadOnly.FullFormulaChecksNr = New Nullable(Of Byte)(aRow.FullFormulaChecksNr)
+                aMRxReadOnly.FullFormulaChecksNr = aRow.FullFormulaChecksNr
             End If
             If aRow.IsPartial2FormulaChecksNrNull Then
                 aMRxReadOnly.Partial2FormulaChecksNr = Nothing
             Else
-                aMRxReadOnly.Partial2FormulaChecksNr = New Nullable(Of Byte)(aRow.Partial2FormulaChecksNr)
+                aMRxReadOnly.Partial2FormulaChecksNr = aRow.Partial2FormulaChecksNr
             End If
             If aRow.IsPartial1FormulaChecksNrNull Then
                 aMRxReadOnly.Partial1FormulaChecksNr = Nothing
             Else
-                aMRxReadOnly.Partial1FormulaChecksNr = New Nullable(Of Byte)(aRow.Partial1FormulaChecksNr)
+                aMRxReadOnly.Partial1FormulaChecksNr = aRow.Partial1FormulaChecksNr
             End If
             aMRxReadOnly.EffectiveDt = aRow.EffectiveDt
             aMRxReadOnly.EndDt = aRow.EndDt
@@ -207,12 +207,12 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsMinAgeMoNrNull Then
                 aPProfileReadOnly.MinAgeMoNr = Nothing
             Else
-                aPProfileReadOnly.MinAgeMoNr = New Nullable(Of Byte)(aRow.MinAgeMoNr)
+                aPProfileReadOnly.MinAgeMoNr = aRow.MinAgeMoNr
             End If
             If aRow.IsMaxAgeMoNrNull Then
                 aPProfileReadOnly.MaxAgeMoNr = Nothing
             Else
-                aPProfileReadOnly.MaxAgeMoNr = New Nullable(Of Byte)(aRow.MaxAgeMoNr)
+                aPProfileReadOnly.MaxAgeMoNr = aRow.MaxAgeMoNr
             End If
             aPProfileReadOnly.FoodPackageSwitchIn = aRow.FoodPackageSwitchIn
             aPProfileReadOnly.Status = aRow.Status
@@ -263,7 +263,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsUnitsPerContainerNull Then
                 aFoodInFoodRule.UnitsPerContainer = Nothing
             Else
-                aFoodInFoodRule.UnitsPerContainer = New Nullable(Of Decimal)(aRow.UnitsPerContainer)
+                aFoodInFoodRule.UnitsPerContainer = aRow.UnitsPerContainer
             End If
             FoodInFoodRuleList.Add(aFoodInFoodRule)
         Next
@@ -279,17 +279,17 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsFullChecksNrNull Then
                 aModelForProfile.FullChecksNr = Nothing
             Else
-                aModelForProfile.FullChecksNr = New Nullable(Of Byte)(aRow.FullChecksNr)
+                aModelForProfile.FullChecksNr = aRow.FullChecksNr
             End If
             If aRow.IsPartial2ChecksNrNull Then
                 aModelForProfile.Partial2ChecksNr = Nothing
             Else
-                aModelForProfile.Partial2ChecksNr = New Nullable(Of Byte)(aRow.Partial2ChecksNr)
+                aModelForProfile.Partial2ChecksNr = aRow.Partial2ChecksNr
             End If
             If aRow.IsPartial1ChecksNrNull Then
                 aModelForProfile.Partial1ChecksNr = Nothing
             Else
-                aModelForProfile.Partial1ChecksNr = New Nullable(Of Byte)(aRow.Partial1ChecksNr)
+                aModelForProfile.Partial1ChecksNr = aRow.Partial1ChecksNr
             End If
             aModelForProfile.DisplaySeqNr = aRow.DisplaySeqNr
             aModelForProfile.DefaultModelIn = aRow.DefaultModelIn
@@ -298,17 +298,17 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsFullFormulaChecksNrNull Then
                 aModelForProfile.FullFormulaChecksNr = Nothing
             Else
-                aModelForProfile.FullFormulaChecksNr = New Nullable(Of Byte)(aRow.FullFormulaChecksNr)
+                aModelForProfile.FullFormulaChecksNr = aRow.FullFormulaChecksNr
             End If
             If aRow.IsPartial1FormulaChecksNrNull Then
                 aModelForProfile.Partial1FormulaChecksNr = Nothing
             Else
-                aModelForProfile.Partial1FormulaChecksNr = New Nullable(Of Byte)(aRow.Partial1FormulaChecksNr)
+                aModelForProfile.Partial1FormulaChecksNr = aRow.Partial1FormulaChecksNr
             End If
             If aRow.IsPartial2FormulaChecksNrNull Then
                 aModelForProfile.Partial2FormulaChecksNr = Nothing
             Else
-                aModelForProfile.Partial2FormulaChecksNr = New Nullable(Of Byte)(aRow.Partial2FormulaChecksNr)
+                aModelForProfile.Partial2FormulaChecksNr = aRow.Partial2FormulaChecksNr
             End If
             aModelForProfile.EffectiveDt = aRow.EffectiveDt
             aModelForProfile.EndDt = aRow.EndDt
@@ -349,12 +349,12 @@ Public Class FoodRulesReadOnlyConvertor
             Else
                 ' These flags keep three states: Nothing for a null column, otherwise True or
                 ' False. A check of "= True" on a Nothing value does not count as True.
-                aFoodInModel.ExemptInfantFormulaIn = New Nullable(Of Boolean)(aRow.ExemptInfantFormulaIn)
+                aFoodInModel.ExemptInfantFormulaIn = aRow.ExemptInfantFormulaIn
             End If
             If aRow.IsMedicalFoodInNull Then
                 aFoodInModel.MedicalFoodIn = Nothing
             Else
-                aFoodInModel.MedicalFoodIn = New Nullable(Of Boolean)(aRow.MedicalFoodIn)
+                aFoodInModel.MedicalFoodIn = aRow.MedicalFoodIn
             End If
             aFoodInModel.UOMCd = aRow.UOMCd
             aFoodInModel.CategoryID = aRow.CategoryID
@@ -367,12 +367,12 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsCashValueVoucherInNull Then
                 aFoodInModel.CashValueVoucherIn = Nothing
             Else
-                aFoodInModel.CashValueVoucherIn = New Nullable(Of Boolean)(aRow.CashValueVoucherIn)
+                aFoodInModel.CashValueVoucherIn = aRow.CashValueVoucherIn
             End If
             If aRow.IsStartFINrNull Then
                 aFoodInModel.StartFINr = Nothing
             Else
-                aFoodInModel.StartFINr = New Nullable(Of Byte)(aRow.StartFINr)
+                aFoodInModel.StartFINr = aRow.StartFINr
             End If
             ' MinimumIssuanceNr is read without a null test, while MultiplierIssuanceNr may be
             ' null and loads as Nothing.
@@ -380,7 +380,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsMultiplierIssuanceNrNull Then
                 aFoodInModel.MultiplierIssuanceNr = Nothing
             Else
-                aFoodInModel.MultiplierIssuanceNr = New Nullable(Of Decimal)(aRow.MultiplierIssuanceNr)
+                aFoodInModel.MultiplierIssuanceNr = aRow.MultiplierIssuanceNr
             End If
             aFoodInModel.CombineAverageIn = aRow.CombineAverageIn
             aFoodInModel.ProrateToZeroIn = aRow.ProrateToZeroIn
@@ -429,15 +429,15 @@ Public Class FoodRulesReadOnlyConvertor
                 ' A null Man_ID becomes a Nullable holding Guid.Empty, not Nothing, so
                 ' HasValue is always True after loading. Code that needs to know whether the
                 ' column was set must compare against Guid.Empty.
-                aProductReadOnly.Man_ID = New Nullable(Of Guid)(Guid.Empty)
+                aProductReadOnly.Man_ID = Guid.Empty
             Else
-                aProductReadOnly.Man_ID = New Nullable(Of Guid)(aRow.Man_ID)
+                aProductReadOnly.Man_ID = aRow.Man_ID
             End If
             aProductReadOnly.MinimumIssuanceNr = aRow.MinimumIssuanceNr
             If aRow.IsMultiplierIssuanceNrNull Then
                 aProductReadOnly.MultiplierIssuanceNr = Nothing
             Else
-                aProductReadOnly.MultiplierIssuanceNr = New Nullable(Of Decimal)(aRow.MultiplierIssuanceNr)
+                aProductReadOnly.MultiplierIssuanceNr = aRow.MultiplierIssuanceNr
             End If
             aProductReadOnly.DecimalBasedIssuanceCd = aRow.DecimalBasedIssuanceCd
             aProductReadOnly.EffectiveDt = aRow.EffectiveDt
@@ -447,7 +447,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsBundlePreferenceNrNull Then
                 aProductReadOnly.BundlePreferenceNr = Nothing
             Else
-                aProductReadOnly.BundlePreferenceNr = New Nullable(Of Integer)(aRow.BundlePreferenceNr)
+                aProductReadOnly.BundlePreferenceNr = aRow.BundlePreferenceNr
             End If
             LoadProdContainerReadOnly(aRow.GetProdContainerReadOnlyRows(), aProductReadOnly.ProdContainerReadOnlyList())
             LoadFRProdReadOnly(aRow.GetFRProdReadOnlyRows(), aProductReadOnly.FRProdReadOnlyList())
@@ -473,29 +473,29 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsPreparedSizeNrNull Then
                 aProdContainerReadOnly.PreparedSizeNr = Nothing
             Else
-                aProdContainerReadOnly.PreparedSizeNr = New Nullable(Of Decimal)(aRow.PreparedSizeNr)
+                aProdContainerReadOnly.PreparedSizeNr = aRow.PreparedSizeNr
             End If
             If aRow.IsOPCon_IDNull Then
                 ' A null OPCon_ID becomes Guid.Empty with HasValue True, as Man_ID does.
                 ' UpdatetableProdContainerReadOnlyRow maps Guid.Empty back to a null column.
-                aProdContainerReadOnly.OPCon_ID = New Nullable(Of Guid)(Guid.Empty)
+                aProdContainerReadOnly.OPCon_ID = Guid.Empty
             Else
-                aProdContainerReadOnly.OPCon_ID = New Nullable(Of Guid)(aRow.OPCon_ID)
+                aProdContainerReadOnly.OPCon_ID = aRow.OPCon_ID
             End If
             If aRow.IsOPCon_OptEquivalentRtNull Then
                 aProdContainerReadOnly.OPCon_OptEquivalentRt = Nothing
             Else
-                aProdContainerReadOnly.OPCon_OptEquivalentRt = New Nullable(Of Decimal)(aRow.OPCon_OptEquivalentRt)
+                aProdContainerReadOnly.OPCon_OptEquivalentRt = aRow.OPCon_OptEquivalentRt
             End If
             If aRow.IsMaxOverridePriceAmtNull Then
                 aProdContainerReadOnly.MaxOverridePriceAmt = Nothing
             Else
-                aProdContainerReadOnly.MaxOverridePriceAmt = New Nullable(Of Decimal)(aRow.MaxOverridePriceAmt)
+                aProdContainerReadOnly.MaxOverridePriceAmt = aRow.MaxOverridePriceAmt
             End If
             If aRow.IsMinOverridePriceAmtNull Then
                 aProdContainerReadOnly.MinOverridePriceAmt = Nothing
             Else
-                aProdContainerReadOnly.MinOverridePriceAmt = New Nullable(Of Decimal)(aRow.MinOverridePriceAmt)
+                aProdContainerReadOnly.MinOverridePriceAmt = aRow.MinOverridePriceAmt
             End If
             aProdContainerReadOnly.DirectShipCandidateIn = aRow.DirectShipCandidateIn
             aProdContainerReadOnly.PriceResendIn = aRow.PriceResendIn
@@ -661,7 +661,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsStartFINrNull Then
                 aMPContainerReadOnly.StartFINr = Nothing
             Else
-                aMPContainerReadOnly.StartFINr = New Nullable(Of Byte)(aRow.StartFINr)
+                aMPContainerReadOnly.StartFINr = aRow.StartFINr
             End If
             MPContainerReadOnlyList.Add(aMPContainerReadOnly)
         Next
@@ -692,12 +692,12 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsPackageSizeNull Then
                 aDetailProductReadOnly.PackageSize = Nothing
             Else
-                aDetailProductReadOnly.PackageSize = New Nullable(Of Decimal)(aRow.PackageSize)
+                aDetailProductReadOnly.PackageSize = aRow.PackageSize
             End If
             If aRow.IsBenefitQtyNull Then
                 aDetailProductReadOnly.BenefitQty = Nothing
             Else
-                aDetailProductReadOnly.BenefitQty = New Nullable(Of Decimal)(aRow.BenefitQty)
+                aDetailProductReadOnly.BenefitQty = aRow.BenefitQty
             End If
             If aRow.IsBenefitDescriptionNull Then
                 aDetailProductReadOnly.BenefitDescription = Nothing
@@ -707,12 +707,12 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsQuantityNull Then
                 aDetailProductReadOnly.Quantity = Nothing
             Else
-                aDetailProductReadOnly.Quantity = New Nullable(Of Decimal)(aRow.Quantity)
+                aDetailProductReadOnly.Quantity = aRow.Quantity
             End If
             If aRow.IsExcludeInNull Then
                 aDetailProductReadOnly.ExcludeIn = Nothing
             Else
-                aDetailProductReadOnly.ExcludeIn = New Nullable(Of Boolean)(aRow.ExcludeIn)
+                aDetailProductReadOnly.ExcludeIn = aRow.ExcludeIn
             End If
             aDetailProductReadOnly.GenericIn = aRow.GenericIn
             If aRow.IsContainerSizeCdNull Then
@@ -738,14 +738,14 @@ Public Class FoodRulesReadOnlyConvertor
             Else
                 ' A null SentDtTm loads as Nothing, and a stored value keeps its offset as a
                 ' DateTimeOffset.
-                aDetailProductReadOnly.SentDtTm = New Nullable(Of DateTimeOffset)(aRow.SentDtTm)
+                aDetailProductReadOnly.SentDtTm = aRow.SentDtTm
             End If
             If aRow.IsMan_IDNull Then
                 ' A null Man_ID becomes a Nullable holding Guid.Empty, so HasValue is True
                 ' even when the column is null.
-                aDetailProductReadOnly.Man_ID = New Nullable(Of Guid)(Guid.Empty)
+                aDetailProductReadOnly.Man_ID = Guid.Empty
             Else
-                aDetailProductReadOnly.Man_ID = New Nullable(Of Guid)(aRow.Man_ID)
+                aDetailProductReadOnly.Man_ID = aRow.Man_ID
             End If
             aDetailProductReadOnly.HidePricesFromVendorIn = aRow.HidePricesFromVendorIn
             aDetailProductReadOnly.InsertStfpID = aRow.InsertStfpID
@@ -768,19 +768,19 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsRebateRtNull Then
                 aUPCRebateRateRO.RebateRt = Nothing
             Else
-                aUPCRebateRateRO.RebateRt = New Nullable(Of Decimal)(aRow.RebateRt)
+                aUPCRebateRateRO.RebateRt = aRow.RebateRt
             End If
             ' Rebate dates may be null and load as Nothing. The write side sets the column
             ' null when the object has no value, so the two directions match.
             If aRow.IsEffectiveDtNull Then
                 aUPCRebateRateRO.EffectiveDt = Nothing
             Else
-                aUPCRebateRateRO.EffectiveDt = New Nullable(Of DateTimeOffset)(aRow.EffectiveDt)
+                aUPCRebateRateRO.EffectiveDt = aRow.EffectiveDt
             End If
             If aRow.IsEndDtNull Then
                 aUPCRebateRateRO.EndDt = Nothing
             Else
-                aUPCRebateRateRO.EndDt = New Nullable(Of DateTimeOffset)(aRow.EndDt)
+                aUPCRebateRateRO.EndDt = aRow.EndDt
             End If
             UPCRebateRateROList.Add(aUPCRebateRateRO)
         Next
@@ -865,13 +865,13 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsSubCatLevelInNull Then
                 aDetailProductPeerGroupReadOnly.SubCatLevelIn = Nothing
             Else
-                aDetailProductPeerGroupReadOnly.SubCatLevelIn = New Nullable(Of Boolean)(aRow.SubCatLevelIn)
+                aDetailProductPeerGroupReadOnly.SubCatLevelIn = aRow.SubCatLevelIn
             End If
             aDetailProductPeerGroupReadOnly.PriceAmt = aRow.PriceAmt
             If aRow.IsStandardDeviationNull Then
                 aDetailProductPeerGroupReadOnly.StandardDeviation = Nothing
             Else
-                aDetailProductPeerGroupReadOnly.StandardDeviation = New Nullable(Of Decimal)(aRow.StandardDeviation)
+                aDetailProductPeerGroupReadOnly.StandardDeviation = aRow.StandardDeviation
             End If
             aDetailProductPeerGroupReadOnly.Factor = aRow.Factor
             aDetailProductPeerGroupReadOnly.EffectiveDt = aRow.EffectiveDt
@@ -879,7 +879,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsSentDtTmNull Then
                 aDetailProductPeerGroupReadOnly.SentDtTm = Nothing
             Else
-                aDetailProductPeerGroupReadOnly.SentDtTm = New Nullable(Of DateTimeOffset)(aRow.SentDtTm)
+                aDetailProductPeerGroupReadOnly.SentDtTm = aRow.SentDtTm
             End If
             aDetailProductPeerGroupReadOnly.InsertDt = aRow.InsertDt
             aDetailProductPeerGroupReadOnly.InsertStfpID = aRow.InsertStfpID
@@ -992,7 +992,7 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsRebateRtNull Then
                 aFIRebateRateRO.RebateRt = Nothing
             Else
-                aFIRebateRateRO.RebateRt = New Nullable(Of Decimal)(aRow.RebateRt)
+                aFIRebateRateRO.RebateRt = aRow.RebateRt
             End If
             If aRow.IsRebateInvoiceDcNull Then
                 aFIRebateRateRO.RebateInvoiceDc = Nothing
@@ -1002,12 +1002,12 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsEffectiveDtNull Then
                 aFIRebateRateRO.EffectiveDt = Nothing
             Else
-                aFIRebateRateRO.EffectiveDt = New Nullable(Of DateTimeOffset)(aRow.EffectiveDt)
+                aFIRebateRateRO.EffectiveDt = aRow.EffectiveDt
             End If
             If aRow.IsEndDtNull Then
                 aFIRebateRateRO.EndDt = Nothing
             Else
-                aFIRebateRateRO.EndDt = New Nullable(Of DateTimeOffset)(aRow.EndDt)
+                aFIRebateRateRO.EndDt = aRow.EndDt
             End If
             FIRebateRateROList.Add(aFIRebateRateRO)
         Next
@@ -1245,17 +1245,17 @@ Public Class FoodRulesReadOnlyConvertor
             If aRow.IsExemptInfantFormulaInNull Then
                 aFoodCategoryReadOnly.ExemptInfantFormulaIn = Nothing
             Else
-                aFoodCategoryReadOnly.ExemptInfantFormulaIn = New Nullable(Of Boolean)(aRow.ExemptInfantFormulaIn)
+                aFoodCategoryReadOnly.ExemptInfantFormulaIn = aRow.ExemptInfantFormulaIn
             End If
             If aRow.IsMedicalFoodInNull Then
                 aFoodCategoryReadOnly.MedicalFoodIn = Nothing
             Else
-                aFoodCategoryReadOnly.MedicalFoodIn = New Nullable(Of Boolean)(aRow.MedicalFoodIn)
+                aFoodCategoryReadOnly.MedicalFoodIn = aRow.MedicalFoodIn
             End If
             If aRow.IsCashValueVoucherInNull Then
                 aFoodCategoryReadOnly.CashValueVoucherIn = Nothing
             Else
-                aFoodCategoryReadOnly.CashValueVoucherIn = New Nullable(Of Boolean)(aRow.CashValueVoucherIn)
+                aFoodCategoryReadOnly.CashValueVoucherIn = aRow.CashValueVoucherIn
             End If
             aFoodCategoryReadOnly.ShortName = aRow.ShortName
             aFoodCategoryReadOnly.EffectiveDt = aRow.EffectiveDt
