@@ -632,8 +632,8 @@ Public Class FoodRulesReadOnlyConvertor
                 ' FoodRulesReadOnlyDataset. For a standalone table DataSet is Nothing, the
                 ' cast yields Nothing, and reading FIRebateRateRO throws
                 ' NullReferenceException.
-                Dim FIRebateRateRO As FoodRulesReadOnlyDataset.FIRebateRateRODataTable = DirectCast(tableProdContainerReadOnly.DataSet, FoodRulesReadOnlyDataset).FIRebateRateRO
-                LoadFIRebateRateROList(aProdContainerReadOnly.FIRebateRateROList, aProdContainerReadOnly.FIRebateRateRODeletedList, FIRebateRateRO)
+                Dim tableFIRebateRateRO As FoodRulesReadOnlyDataset.FIRebateRateRODataTable = DirectCast(tableProdContainerReadOnly.DataSet, FoodRulesReadOnlyDataset).FIRebateRateRO
+                LoadFIRebateRateROList(aProdContainerReadOnly.FIRebateRateROList, aProdContainerReadOnly.FIRebateRateRODeletedList, tableFIRebateRateRO)
             End If
         Next
 

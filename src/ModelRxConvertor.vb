@@ -77,56 +77,56 @@ Public Class ModelRxConvertor
 
         For Each row As TALMEBEX.Services.FoodManagement.Datasets.ModelDatset.ModelRxRow In tableModelRx.Rows
 
-            Dim FormulationRx As New WIC.ModelRx
-            FormulationRx.ID = row.ID
-            FormulationRx.Name = row.Name
+            Dim objModelRx As New WIC.ModelRx
+            objModelRx.ID = row.ID
+            objModelRx.Name = row.Name
             ' The typed getter throws StrongTypingException on DBNull, so each nullable column is
             ' tested first. Nothing leaves the value empty, and UpdatetableModelRxRow writes an
             ' empty value back as DBNull.
             If row.IsFullChecksNrNull Then
-                FormulationRx.FullChecksNr = Nothing
+                objModelRx.FullChecksNr = Nothing
             Else
-                FormulationRx.FullChecksNr = row.FullChecksNr
+                objModelRx.FullChecksNr = row.FullChecksNr
             End If
             If row.IsPartial2ChecksNrNull Then
-                FormulationRx.Partial2ChecksNr = Nothing
+                objModelRx.Partial2ChecksNr = Nothing
             Else
-                FormulationRx.Partial2ChecksNr = row.Partial2ChecksNr
+                objModelRx.Partial2ChecksNr = row.Partial2ChecksNr
             End If
             If row.IsPartial1ChecksNrNull Then
-                FormulationRx.Partial1ChecksNr = Nothing
+                objModelRx.Partial1ChecksNr = Nothing
             Else
-                FormulationRx.Partial1ChecksNr = row.Partial1ChecksNr
+                objModelRx.Partial1ChecksNr = row.Partial1ChecksNr
             End If
             ' These columns are read with no null test, so a DBNull in any of them throws here.
-            FormulationRx.DisplaySeqNr = row.DisplaySeqNr
-            FormulationRx.InsertStfpID = row.InsertStfpID
-            FormulationRx.InsertDt = row.InsertDt
-            FormulationRx.ModifyStfpID = row.ModifyStfpID
-            FormulationRx.ModifyDt = row.ModifyDt
+            objModelRx.DisplaySeqNr = row.DisplaySeqNr
+            objModelRx.InsertStfpID = row.InsertStfpID
+            objModelRx.InsertDt = row.InsertDt
+            objModelRx.ModifyStfpID = row.ModifyStfpID
+            objModelRx.ModifyDt = row.ModifyDt
             If row.IsFullFormulaChecksNrNull Then
-                FormulationRx.FullFormulaChecksNr = Nothing
+                objModelRx.FullFormulaChecksNr = Nothing
             Else
-                FormulationRx.FullFormulaChecksNr = row.FullFormulaChecksNr
+                objModelRx.FullFormulaChecksNr = row.FullFormulaChecksNr
             End If
             If row.IsPartial2FormulaChecksNrNull Then
-                FormulationRx.Partial2FormulaChecksNr = Nothing
+                objModelRx.Partial2FormulaChecksNr = Nothing
             Else
-                FormulationRx.Partial2FormulaChecksNr = row.Partial2FormulaChecksNr
+                objModelRx.Partial2FormulaChecksNr = row.Partial2FormulaChecksNr
             End If
             If row.IsPartial1FormulaChecksNrNull Then
-                FormulationRx.Partial1FormulaChecksNr = Nothing
+                objModelRx.Partial1FormulaChecksNr = Nothing
             Else
-                FormulationRx.Partial1FormulaChecksNr = row.Partial1FormulaChecksNr
+                objModelRx.Partial1FormulaChecksNr = row.Partial1FormulaChecksNr
             End If
-            FormulationRx.EffectiveDt = row.EffectiveDt
-            FormulationRx.EndDt = row.EndDt
+            objModelRx.EffectiveDt = row.EffectiveDt
+            objModelRx.EndDt = row.EndDt
 
             ' Children come through the dataset relations, so only rows linked to this ModelRx are
             ' loaded. Child rows whose parent is not in the ModelRx table are never read.
-            LoadModRXPartProfile(row.GetModRXPartProfileRows(), FormulationRx.ModRXPartProfileList)
-            LoadModProdContainer(row.GetModProdContainerRows(), FormulationRx.ModProdContainerList)
-            _entity.ModelRxList.Add(FormulationRx)
+            LoadModRXPartProfile(row.GetModRXPartProfileRows(), objModelRx.ModRXPartProfileList)
+            LoadModProdContainer(row.GetModProdContainerRows(), objModelRx.ModProdContainerList)
+            _entity.ModelRxList.Add(objModelRx)
 
         Next
 
@@ -292,15 +292,15 @@ Public Class ModelRxConvertor
         '-- Simply read the object values from the table and create new objects and copy the data from the table
         For Each row As TALMEBEX.Services.FoodManagement.Datasets.ModelDatset.ModRXPartProfileRow In rows
 
-            Dim FormulationRxPartProfile As New WIC.ModRXPartProfile
-            FormulationRxPartProfile.ID = row.ID
-            FormulationRxPartProfile.MRx_ID = row.MRx_ID
-            FormulationRxPartProfile.PPro_ID = row.PPro_ID
-            FormulationRxPartProfile.DefaultModelIn = row.DefaultModelIn
-            FormulationRxPartProfile.InsertStfpID = row.InsertStfpID
-            FormulationRxPartProfile.InsertDt = row.InsertDt
+            Dim objModRXPartProfile As New WIC.ModRXPartProfile
+            objModRXPartProfile.ID = row.ID
+            objModRXPartProfile.MRx_ID = row.MRx_ID
+            objModRXPartProfile.PPro_ID = row.PPro_ID
+            objModRXPartProfile.DefaultModelIn = row.DefaultModelIn
+            objModRXPartProfile.InsertStfpID = row.InsertStfpID
+            objModRXPartProfile.InsertDt = row.InsertDt
 
-            ModRXPartProfileList.Add(FormulationRxPartProfile)
+            ModRXPartProfileList.Add(objModRXPartProfile)
 
         Next
 
@@ -391,32 +391,32 @@ Public Class ModelRxConvertor
         '-- Simply read the object values from the table and create new objects and copy the data from the table
         For Each row As TALMEBEX.Services.FoodManagement.Datasets.ModelDatset.ModProdContainerRow In rows
 
-            Dim FormulationRxProductContainer As New WIC.ModProdContainer
-            FormulationRxProductContainer.ID = row.ID
-            FormulationRxProductContainer.MRx_ID = row.MRx_ID
-            FormulationRxProductContainer.PCon_ID = row.PCon_ID
+            Dim objModProdContainer As New WIC.ModProdContainer
+            objModProdContainer.ID = row.ID
+            objModProdContainer.MRx_ID = row.MRx_ID
+            objModProdContainer.PCon_ID = row.PCon_ID
             ' A null OddEvenCd is read as String.Empty, and the write side turns an empty code
             ' back into DBNull. Null and empty both round-trip as DBNull, so a stored empty string
             ' is saved back as DBNull.
             If row.IsOddEvenCdNull Then
-                FormulationRxProductContainer.OddEvenCd = String.Empty
+                objModProdContainer.OddEvenCd = String.Empty
             Else
-                FormulationRxProductContainer.OddEvenCd = row.OddEvenCd
+                objModProdContainer.OddEvenCd = row.OddEvenCd
             End If
-            FormulationRxProductContainer.InsertStfpID = row.InsertStfpID
-            FormulationRxProductContainer.InsertDt = row.InsertDt
-            FormulationRxProductContainer.ModifyStfpID = row.ModifyStfpID
-            FormulationRxProductContainer.ModifyDt = row.ModifyDt
+            objModProdContainer.InsertStfpID = row.InsertStfpID
+            objModProdContainer.InsertDt = row.InsertDt
+            objModProdContainer.ModifyStfpID = row.ModifyStfpID
+            objModProdContainer.ModifyDt = row.ModifyDt
             If row.IsStartFINrNull Then
-                FormulationRxProductContainer.StartFINr = Nothing
+                objModProdContainer.StartFINr = Nothing
             Else
-                FormulationRxProductContainer.StartFINr = row.StartFINr
+                objModProdContainer.StartFINr = row.StartFINr
             End If
-            FormulationRxProductContainer.FullItemQt = row.FullItemQt
-            FormulationRxProductContainer.Partial2ItemQt = row.Partial2ItemQt
-            FormulationRxProductContainer.Partial1ItemQt = row.Partial1ItemQt
+            objModProdContainer.FullItemQt = row.FullItemQt
+            objModProdContainer.Partial2ItemQt = row.Partial2ItemQt
+            objModProdContainer.Partial1ItemQt = row.Partial1ItemQt
             
-            ModProdContainerList.Add(FormulationRxProductContainer)
+            ModProdContainerList.Add(objModProdContainer)
 
         Next
 
