@@ -47,9 +47,8 @@ Public Class ParticipantProfileConvertor
     ''' UpdatetableParticipantProfileRow turns that empty string back into a null.
     ''' </summary>
     Private Sub LoadParticipantProfile(ByVal tableParticipantProfile As ParticipantProfilesDataset.ParticipantProfileDataTable)
-        Dim DataRowCollection As System.Data.DataRowCollection = tableParticipantProfile.Rows
         Dim tableParticipantProfileRow As ParticipantProfilesDataset.ParticipantProfileRow
-        For Each tableParticipantProfileRow In DataRowCollection
+        For Each tableParticipantProfileRow In tableParticipantProfile.Rows
             Dim ParticipantProfile As New ParticipantProfile()
             ParticipantProfile.ID = tableParticipantProfileRow.ID
             ParticipantProfile.ParticipantTypeCd = tableParticipantProfileRow.ParticipantTypeCd

@@ -38,9 +38,8 @@ Public Class ProfileFallbackReadOnlyConvertor
     ''' it.
     ''' </summary>
     Private Sub LoadProfileFallbackReadOnly(ByVal tableProfileFallbackReadOnly As ProfileFallbackReadOnlyDataset.ProfileFallbackReadOnlyDataTable)
-        Dim DataRowCollection As System.Data.DataRowCollection = tableProfileFallbackReadOnly.Rows
         Dim tableProfileFallbackReadOnlyRow As ProfileFallbackReadOnlyDataset.ProfileFallbackReadOnlyRow
-        For Each tableProfileFallbackReadOnlyRow In DataRowCollection
+        For Each tableProfileFallbackReadOnlyRow In tableProfileFallbackReadOnly.Rows
             Dim ProfileFallbackReadOnly As New ProfileFallbackReadOnly()
             ProfileFallbackReadOnly.ID = tableProfileFallbackReadOnlyRow.ID
             ProfileFallbackReadOnly.MinAge = tableProfileFallbackReadOnlyRow.MinAge
